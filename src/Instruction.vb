@@ -34,7 +34,7 @@ Partial Public Class Instruction
     End Sub
 
 
-    Public Overrides Function LoadComplete(Optional ByVal bnew As Boolean = True) As Boolean
+    Public Overrides Function LoadComplete(ByVal bnew As Boolean) As Boolean
         Populate()
         Me.ZTableName = "XXX"
 

@@ -68,11 +68,10 @@ Public Class Referral
 
         sSQL = "select care_additional_id, a.referral_patient_id , b.first_name, b.last_name, b.title, b.credentials, " _
             & "a.description, start_dt, a.referral_code, c.description reffdesc " _
-            & "from patient_care_additional a, patient b, cqm_referral_codes c " _
+            & "from patient_care_additional a left outer join cqm_referral_codes c on a.referral_code = c.referral_code, patient b " _
             & "where a.patient_id = " & gnCurrentPatientId.ToString _
             & " and care_type = 'REFERRAL' " _
             & " and a.referral_patient_id = b.patient_id" _
-            & " and a.referral_code *= c.referral_code" _
             & " order by a.start_dt desc"
 
         rowR = dbHelper.ExecuteReader(globals.gDBConnection1, CommandType.Text, sSQL)
