@@ -55,6 +55,20 @@ Namespace Melralin.Solutions.swWindowControls
         Public Property ZTableName As String
 
         ''' <summary>
+        ''' -1 clears the selection, as on .NET; Mono moves a bound list back to its first item, and a
+        ''' second -1 clears it.
+        ''' </summary>
+        Public Overrides Property SelectedIndex As Integer
+            Get
+                Return MyBase.SelectedIndex
+            End Get
+            Set(ByVal value As Integer)
+                MyBase.SelectedIndex = value
+                If value = -1 Then MyBase.SelectedIndex = -1
+            End Set
+        End Property
+
+        ''' <summary>
         ''' Fills the list from the SQL stored in combo_boxes for ZComboBoxId: the first column is
         ''' the value, the second the text shown. Nothing is selected afterwards.
         ''' </summary>
