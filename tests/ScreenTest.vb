@@ -1,3 +1,4 @@
+Imports System.Linq
 Imports System.Reflection
 Imports C1.Win.C1FlexGrid
 Imports Melralin.Solutions.swdbhelper
@@ -49,6 +50,11 @@ Public MustInherit Class ScreenTest
     Protected Shared Sub Type(ByVal screen As Form, ByVal name As String, ByVal text As String)
         Find(Of Control)(screen, name).Text = text
     End Sub
+
+    Protected Shared Function Items(ByVal screen As Form, ByVal name As String) As List(Of String)
+        Dim combo As ComboBox = Find(Of ComboBox)(screen, name)
+        Return combo.Items.Cast(Of Object).Select(Function(item) combo.GetItemText(item)).ToList
+    End Function
 
     Protected Shared Function Grid(ByVal screen As Form) As C1FlexGrid
         Return Find(Of C1FlexGrid)(screen, "fgPlan")

@@ -1,0 +1,53 @@
+Public Class InstructionTests
+    Inherits ScreenTest
+
+    <Fact>
+    Public Sub ListsInstructions()
+        Dim screen As Instruction = Open(Of Instruction)()
+        Assert.Equal({#11/2/2026#.ToShortDateString & "|Avoid lifting heavy loads|Active"}, Shown(screen, 1, 2, 4))
+        Assert.True(screen.ScreenHasDataCustom)
+    End Sub
+
+    <Fact>
+    Public Sub AddNeedsTheInstruction()
+        gnCurrentPatientId = 99
+        Dim screen As Instruction = Open(Of Instruction)()
+        Assert.Equal("Please enter all information before pressing Add", Answer(Sub() Click(screen, "pbAdd")))
+        Assert.False(screen.ScreenHasDataCustom)
+        Type(screen, "txtInstruction", "Ice after exercise")
+        Click(screen, "pbAdd")
+        Assert.True(screen.ScreenHasDataCustom)
+    End Sub
+
+    <Fact>
+    Public Sub SaveInsertsAnAddedInstructionAsActiveAndAuditsIt()
+        Dim screen As Instruction = Open(Of Instruction)()
+        Type(screen, "txtInstruction", "Ice after exercise")
+        Click(screen, "pbAdd")
+        screen.SaveData()
+        Assert.Equal({"INSTRUCT|Ice after exercise|Active|2026-12-10|7"}, _
+            Rows("select care_type, description, status, start_dt, create_employee_id from patient_care_additional where care_additional_id = 10"))
+        Assert.Equal({"40|1|2|3||Ice after exercise - Ice after exercise|visits|Add Instruction|M|7"}, Audits)
+    End Sub
+
+    <Fact>
+    Public Sub InActiveEndsASavedInstructionOnTheVisitDate()
+        Dim screen As Instruction = Open(Of Instruction)()
+        Grid(screen).Row = 1
+        Click(screen, "pbInactive")
+        screen.SaveData()
+        Assert.Equal({"InActive|2026-12-10"}, Rows("select status, end_dt from patient_care_additional where care_additional_id = 6"))
+        Assert.Equal({"40|1|2|3|Avoid lifting heavy loads - Active|Avoid lifting heavy loads - InActive|visits|Update Instruction|M|7"}, Audits)
+    End Sub
+
+    <Fact>
+    Public Sub AFailingStatementReachesTheErrorHandler()
+        Dim screen As Instruction = Open(Of Instruction)()
+        Rows("drop table visit_audit")
+        Type(screen, "txtInstruction", "Ice after exercise")
+        Click(screen, "pbAdd")
+        Assert.Contains("visit_audit", Answer(Sub() screen.SaveData()))
+        Assert.Equal({"1"}, Rows("select count(*) from patient_care_additional where care_additional_id = 10"))
+    End Sub
+
+End Class
