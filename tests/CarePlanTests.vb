@@ -49,11 +49,7 @@ Public Class CarePlanTests
     <Fact>
     Public Sub InActiveEndsASavedPlanOnTheVisitDate()
         Dim screen As CarePlan = Open(Of CarePlan)()
-        Grid(screen).Row = 1
-        Click(screen, "pbInactive")
-        screen.SaveData()
-        Assert.Equal({"InActive|2026-12-10"}, Rows("select status, end_dt from patient_care_additional where care_additional_id = 1"))
-        Assert.Equal({"40|1|2|3|Reduce back pain - Active|Reduce back pain - InActive|visits|Update Care Plan|M|7"}, Audits)
+        AssertInActiveEndsOnTheVisitDate(screen, 1, "Reduce back pain", "Update Care Plan")
     End Sub
 
 End Class

@@ -52,11 +52,7 @@ Public Class FunctionalTests
     <Fact>
     Public Sub InActiveEndsASavedStatusOnTheVisitDate()
         Dim screen As Functional = Open(Of Functional)()
-        Grid(screen).Row = 1
-        Click(screen, "pbInactive")
-        screen.SaveData()
-        Assert.Equal({"InActive|2026-12-10"}, Rows("select status, end_dt from patient_care_additional where care_additional_id = 4"))
-        Assert.Equal({"40|1|2|3|Walks a mile without pain - Active|Walks a mile without pain - InActive|visits|Update Functional|M|7"}, Audits)
+        AssertInActiveEndsOnTheVisitDate(screen, 4, "Walks a mile without pain", "Update Functional")
     End Sub
 
     <Fact>

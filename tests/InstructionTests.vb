@@ -33,11 +33,7 @@ Public Class InstructionTests
     <Fact>
     Public Sub InActiveEndsASavedInstructionOnTheVisitDate()
         Dim screen As Instruction = Open(Of Instruction)()
-        Grid(screen).Row = 1
-        Click(screen, "pbInactive")
-        screen.SaveData()
-        Assert.Equal({"InActive|2026-12-10"}, Rows("select status, end_dt from patient_care_additional where care_additional_id = 6"))
-        Assert.Equal({"40|1|2|3|Avoid lifting heavy loads - Active|Avoid lifting heavy loads - InActive|visits|Update Instruction|M|7"}, Audits)
+        AssertInActiveEndsOnTheVisitDate(screen, 6, "Avoid lifting heavy loads", "Update Instruction")
     End Sub
 
     <Fact>

@@ -102,6 +102,18 @@ Public MustInherit Class ScreenTest
     End Function
 
     ''' <summary>
+    ''' Marks the first listed row InActive and saves: the row ends on the visit date, audited.
+    ''' </summary>
+    Protected Shared Sub AssertInActiveEndsOnTheVisitDate(ByVal screen As swfrmWfStandard, ByVal id As Integer, _
+            ByVal text As String, ByVal auditColumn As String)
+        Grid(screen).Row = 1
+        Click(screen, "pbInactive")
+        screen.SaveData()
+        Assert.Equal({"InActive|2026-12-10"}, Rows("select status, end_dt from patient_care_additional where care_additional_id = " & id))
+        Assert.Equal({"40|1|2|3|" & text & " - Active|" & text & " - InActive|visits|" & auditColumn & "|M|7"}, Audits)
+    End Sub
+
+    ''' <summary>
     ''' Runs an action that opens a dialog, lets reply answer it (a message box is closed), and
     ''' returns the dialog's message, or "" when none opened.
     ''' </summary>
