@@ -87,7 +87,7 @@ Public Class SqlServerStandIn
                     Select Case type
                         Case &H12 : answer.PreloginAnswer()
                         Case &H10 : answer.LoginAnswer()
-                        Case &H1 : Execute(db, answer, Encoding.Unicode.GetString(message, SkipHeaders(message), message.Length - SkipHeaders(message)), Nothing)
+                        Case &H1 : Execute(db, answer, Encoding.Unicode.GetString(message).Substring(SkipHeaders(message) \ 2), Nothing)
                         Case &H3 : ExecuteRpc(db, answer, message)
                         Case Else : answer.Done(&HFD, 0, 0, 0)
                     End Select
@@ -170,8 +170,6 @@ Public Class SqlServerStandIn
                 reader.ReadByte()
                 Select Case reader.ReadByte
                     Case 0 : Return DBNull.Value
-                    Case 1 : Return CInt(reader.ReadByte)
-                    Case 2 : Return CInt(reader.ReadInt16)
                     Case 4 : Return reader.ReadInt32
                     Case Else : Return reader.ReadInt64
                 End Select
