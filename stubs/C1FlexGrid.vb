@@ -1,6 +1,7 @@
 ' Stand-in for the vendor's grid control C1.Win.C1FlexGrid, which no registry serves: the members
 ' the screens call, drawing a fixed header row and the visible data rows. ColumnInfo is this
 ' stand-in's own plain format: columns separated by ";", each "Caption,Width"; width 0 hides one.
+' Data rows taller than the grid scroll under the header by a scroll bar and the mouse wheel.
 Imports System.ComponentModel
 
 Namespace C1.Win.C1FlexGrid
@@ -20,6 +21,7 @@ Namespace C1.Win.C1FlexGrid
         Private mWidths As Integer() = {}
         Private mColumnInfo As String = ""
         Private mRow As Integer = -1
+        Private WithEvents mScrollBar As New VScrollBar With {.Dock = DockStyle.Right, .Visible = False}
 
         Public Property AllowEditing As Boolean = True
         Public Property ExtendLastCol As Boolean
@@ -31,6 +33,7 @@ Namespace C1.Win.C1FlexGrid
             SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or _
                 ControlStyles.ResizeRedraw Or ControlStyles.UserPaint, True)
             BackColor = SystemColors.Window
+            Controls.Add(mScrollBar)
         End Sub
 
         Public ReadOnly Property Rows As RowCollection
@@ -139,13 +142,45 @@ Namespace C1.Win.C1FlexGrid
                     used += w
                 Next
                 Dim last As Integer = Array.FindLastIndex(widths, Function(w) w > 0)
-                If last >= 0 AndAlso used < ClientSize.Width - 1 Then widths(last) += ClientSize.Width - 1 - used
+                Dim room As Integer = ClientSize.Width - 1
+                If mScrollBar.Visible Then room -= mScrollBar.Width
+                If last >= 0 AndAlso used < room Then widths(last) += room - used
             End If
             Return widths
         End Function
 
+        ''' <summary>
+        ''' Shows the scroll bar while the visible data rows are taller than the room under the header.
+        ''' </summary>
+        Private Sub UpdateScrollBar()
+            Dim rowsHeight As Integer = 0
+            For r As Integer = 1 To mRows.Count - 1
+                If mRows(r).Visible Then rowsHeight += mRows(r).Height
+            Next
+            Dim room As Integer = ClientSize.Height
+            If mRows.Count > 0 AndAlso mRows(0).Visible Then room -= mRows(0).Height
+            room = Math.Max(1, room)
+            mScrollBar.Visible = rowsHeight > room
+            mScrollBar.Maximum = Math.Max(0, rowsHeight - 1)
+            mScrollBar.LargeChange = room
+            mScrollBar.SmallChange = mRows.DefaultSize
+            mScrollBar.Value = Math.Min(mScrollBar.Value, Math.Max(0, rowsHeight - room))
+        End Sub
+
+        Private Sub mScrollBar_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles mScrollBar.ValueChanged
+            Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
+            MyBase.OnMouseWheel(e)
+            If Not mScrollBar.Visible Then Return
+            Dim top As Integer = mScrollBar.Maximum - mScrollBar.LargeChange + 1
+            mScrollBar.Value = Math.Max(0, Math.Min(top, mScrollBar.Value - e.Delta * 3 * mScrollBar.SmallChange \ 120))
+        End Sub
+
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             MyBase.OnPaint(e)
+            UpdateScrollBar()
             Dim widths As Integer() = ShownWidths()
             Dim y As Integer = 0
             For r As Integer = 0 To mRows.Count - 1
@@ -171,6 +206,10 @@ Namespace C1.Win.C1FlexGrid
                     x += widths(c)
                 Next
                 y += height
+                If r = 0 Then
+                    e.Graphics.ExcludeClip(New Rectangle(0, 0, ClientSize.Width, y))
+                    y -= mScrollBar.Value
+                End If
             Next
         End Sub
 
@@ -187,6 +226,7 @@ Namespace C1.Win.C1FlexGrid
                     If r > 0 Then Row = r
                     Exit For
                 End If
+                If r = 0 Then y -= mScrollBar.Value
             Next
         End Sub
 
