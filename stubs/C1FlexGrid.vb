@@ -164,7 +164,14 @@ Namespace C1.Win.C1FlexGrid
             mScrollBar.Maximum = Math.Max(0, rowsHeight - 1)
             mScrollBar.LargeChange = room
             mScrollBar.SmallChange = mRows.DefaultSize
-            mScrollBar.Value = Math.Min(mScrollBar.Value, Math.Max(0, rowsHeight - room))
+            ScrollTo(mScrollBar.Value)
+        End Sub
+
+        ''' <summary>
+        ''' Moves the rows to the given scroll position, kept between the first row and the last screenful.
+        ''' </summary>
+        Private Sub ScrollTo(ByVal value As Integer)
+            mScrollBar.Value = Math.Max(0, Math.Min(value, mScrollBar.Maximum - mScrollBar.LargeChange + 1))
         End Sub
 
         Private Sub mScrollBar_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles mScrollBar.ValueChanged
@@ -174,8 +181,7 @@ Namespace C1.Win.C1FlexGrid
         Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
             MyBase.OnMouseWheel(e)
             If Not mScrollBar.Visible Then Return
-            Dim top As Integer = mScrollBar.Maximum - mScrollBar.LargeChange + 1
-            mScrollBar.Value = Math.Max(0, Math.Min(top, mScrollBar.Value - e.Delta * 3 * mScrollBar.SmallChange \ 120))
+            ScrollTo(mScrollBar.Value - e.Delta * 3 * mScrollBar.SmallChange \ 120)
         End Sub
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
