@@ -7,7 +7,7 @@ Imports melralin.solutions.swdbhelper
 ''' Keeps a patient's care plans in fgPlan and writes additions and status changes to
 ''' patient_care_additional when the form is saved. Grid columns: 0 key (0 means not yet saved), 1
 ''' shown date, 2 shown goal and instructions, 3 SNOMED id, 4 current status, 5 goal, 6
-''' instructions, 7 status as loaded, 8 end date, 9 start date as a Date.
+''' instructions, 7 status as loaded or last saved, 8 end date, 9 start date as a Date.
 ''' </summary>
 Public Class CarePlan
     ''' <summary>
@@ -49,8 +49,7 @@ Public Class CarePlan
     End Function
 
     Public Overrides Function SaveComplete() As Boolean
-        Me.UpdateCare()
-        Return True
+        Return Me.UpdateCare()
     End Function
 #End Region
 
@@ -89,7 +88,7 @@ Public Class CarePlan
         fgPlan.AutoSizeRows()
     End Sub
 
-    Private Sub UpdateCare()
+    Private Function UpdateCare() As Boolean
 
         Dim iRow As Integer
         Dim rowThis As C1.Win.C1FlexGrid.Row
@@ -102,8 +101,8 @@ Public Class CarePlan
             For Each rowThis In fgPlan.Rows
                 ' Row 0 holds no plan data and is skipped.
                 If iRow > 0 Then
-                    ' Key 0 marks a row added on this screen. Such rows always go to the insert
-                    ' branch, so their empty column 7 is never compared.
+                    ' Key 0 marks a row added on this screen. Once inserted, it takes its key and
+                    ' the status it was saved with, so a later save does not insert it again.
                     If rowThis(0) = 0 Then  ''new care added
                         iKey = GetKey("patient_care_additional", "care_additional_id")
                         ' Format "u" begins with yyyy-MM-dd, and the first 10 characters keep the
@@ -127,9 +126,11 @@ Public Class CarePlan
                             rowThis(5).ToString.Trim.Replace("'", "''") & "','" & _
                             rowThis(6).ToString.Trim.Replace("'", "''") & "'," & _
                             strDate & "," & _
-                            CLng(rowThis(3)).ToString & ",'Active'," & _
+                            CLng(rowThis(3)).ToString & ",@status," & _
                             gnEmployeeId.ToString & ",1)"
-                        dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, strSql)
+                        dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, strSql, New SqlParameter("@status", rowThis(4)))
+                        rowThis(0) = iKey
+                        rowThis(7) = rowThis(4)
                         AuditDataInfo.OriginalValue = ""
                         AuditDataInfo.CurrentValue = rowThis(5).ToString.Trim & " - " & rowThis(6).ToString.Trim
                         AuditDataInfo.Column = "Add Care Plan"
@@ -153,6 +154,7 @@ Public Class CarePlan
                                 "where patient_id = " & gnCurrentPatientId.ToString & _
                                 " and care_additional_id = " & rowThis(0).ToString
                             dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, strSql)
+                            rowThis(7) = rowThis(4)
                             AuditDataInfo.OriginalValue = rowThis(5).ToString.Trim & " - Active"
                             AuditDataInfo.CurrentValue = rowThis(5).ToString.Trim & " - InActive"
                             AuditDataInfo.Column = "Update Care Plan"
@@ -165,12 +167,14 @@ Public Class CarePlan
             Next
             ' Audit entries are written only after every row has been processed.
             PerformAudits()
+            Return True
         Catch ex As Exception
 
             GlobalErrorHandler(ex)
+            Return False
 
         End Try
-    End Sub
+    End Function
 
 #End Region
 
@@ -202,7 +206,7 @@ Public Class CarePlan
 
         Dim rowThis As C1.Win.C1FlexGrid.Row
         rowThis = fgPlan.Rows.Add
-        ' Key 0 makes UpdateCare insert this row as Active. Column 7 stays empty.
+        ' Key 0 makes UpdateCare insert this row with the status in column 4.
         rowThis(0) = 0
         rowThis(1) = dtpDate.Value.ToShortDateString
         rowThis(2) = txtGoal.Text & vbCrLf & txtInstructions.Text

@@ -47,8 +47,7 @@ Public Class CareTeam
     End Function
 
     Public Overrides Function SaveComplete() As Boolean
-        UpdateCare()
-        Return True
+        Return UpdateCare()
     End Function
     Private Sub Populate()
         Dim sSQL As String = "select care_additional_id, a.provider_id , a.office_id, b.first_name, b.last_name, "
@@ -75,7 +74,7 @@ Public Class CareTeam
         fgPlan.AutoSizeRows()
 
     End Sub
-    Private Sub UpdateCare()
+    Private Function UpdateCare() As Boolean
 
         Dim i As Integer
 
@@ -84,8 +83,8 @@ Public Class CareTeam
             For Each pl As Row In fgPlan.Rows
                 Dim sSQL, sDt As String
                 Dim au As New StructAudits
-                ' Hidden rows were removed by the user. A hidden row with id 0 was never saved, so
-                ' neither branch writes anything for it.
+                ' Hidden rows were removed by the user. A hidden row with id 0 was never saved, or
+                ' was deleted by an earlier save, so neither branch writes anything for it.
                 If i > 0 Then
                     'check for visible = false 
                     If Not pl.Visible Then
@@ -94,6 +93,7 @@ Public Class CareTeam
                             sSQL = "delete from patient_care_additional where patient_id = " & gnCurrentPatientId.ToString
                             sSQL &= " and care_additional_id = " & pl(0).ToString
                             ExecuteNonQuery(gDBConnection1, CommandType.Text, sSQL)
+                            pl(0) = 0
                             au.OriginalValue = pl(2).ToString.Trim & " - " & pl(3).ToString.Trim
                             au.CurrentValue = ""
                             au.Column = "Remove Care Team"
@@ -112,6 +112,7 @@ Public Class CareTeam
                         sSQL &= sDt & "," & gnEmployeeId.ToString & ",1)"
 
                         ExecuteNonQuery(gDBConnection1, CommandType.Text, sSQL)
+                        pl(0) = iCase
 
                         au.OriginalValue = ""
                         au.CurrentValue = pl(2).ToString.Trim & " - " & pl(3).ToString.Trim
@@ -124,11 +125,13 @@ Public Class CareTeam
             ' Runs only if every statement succeeded, because any exception jumps to the handler
             ' first.
             PerformAudits()
+            Return True
         Catch ex As Exception
             GlobalErrorHandler(ex)
+            Return False
         End Try
 
-    End Sub
+    End Function
     Private Sub pbAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbAdd.Click
         ' validate 
         If cmbOffice.Text = "" Or cmbProvider.Text = "" Then

@@ -45,8 +45,7 @@ Public Class Functional
     End Function
 
     Public Overrides Function SaveComplete() As Boolean
-        UpdateCare()
-        Return True
+        Return UpdateCare()
     End Function
 
     Private Sub Populate()
@@ -90,7 +89,7 @@ Public Class Functional
 
     End Sub
 
-    Private Sub UpdateCare()
+    Private Function UpdateCare() As Boolean
 
         Dim sql As String
         Dim rowx As C1.Win.C1FlexGrid.Row
@@ -121,10 +120,13 @@ Public Class Functional
                         intCareId.ToString & ",'FUNCTION','" & _
                         rowx(6).ToString.Trim.Replace("'", "''") & "'," & _
                         dtStart & "," & _
-                        CLng(rowx(3)).ToString & ",'Active'," & _
+                        CLng(rowx(3)).ToString & ",@status," & _
                         gnEmployeeId.ToString & ",1)"
 
-                        dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, sql)
+                        dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, sql, New SqlClient.SqlParameter("@status", rowx(4)))
+                        ' The row now holds its key and saved status, so a later save skips it.
+                        rowx(0) = intCareId
+                        rowx(7) = rowx(4)
 
                         audit.OriginalValue = ""
                         audit.CurrentValue = rowx(6).ToString.Trim & " - " & rowx(6).ToString.Trim
@@ -144,13 +146,14 @@ Public Class Functional
                         Call PlanAudit.Add(audit)
 
                     Else
-                        ' Column 7 holds the status as loaded and column 4 the status as edited. A
-                        ' loaded row is updated only when the two differ. The Inactive button only
-                        ' ever sets "InActive", so an update only deactivates a row.
+                        ' Column 7 holds the status as loaded or last saved and column 4 the status
+                        ' as edited. A loaded row is updated only when the two differ. The Inactive
+                        ' button only ever sets "InActive", so an update only deactivates a row.
                         If rowx(4) <> rowx(7) Then
                             sql = "update patient_care_additional set status = 'InActive', end_dt = '" & gCurrentVisitDate.ToString("u").Substring(0, 10) & "' where patient_id = " & gnCurrentPatientId.ToString & " and care_additional_id = " & rowx(0).ToString
 
                             dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, sql)
+                            rowx(7) = rowx(4)
 
                             audit.OriginalValue = rowx(6).ToString.Trim & " - Active"
                             audit.CurrentValue = rowx(6).ToString.Trim & " - InActive"
@@ -168,13 +171,15 @@ Public Class Functional
             ' Audits are written only after every row is processed. An exception jumps to the
             ' catch block, and PerformAudits is not called.
             Call PerformAudits()
+            Return True
 
         Catch ex As Exception
             Call GlobalErrorHandler(ex)
+            Return False
 
         End Try
 
-    End Sub
+    End Function
 
     Private Sub pbGetSnoMed_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbGetSnoMed.Click
 
@@ -206,7 +211,7 @@ Public Class Functional
 
             rowx = fgPlan.Rows.Add
             ' An id of 0 marks a row that has not been saved yet; UpdateCare inserts these rows
-            ' with a new key.
+            ' with a new key and the status in column 4.
             rowx(0) = 0
             rowx(1) = dtpDate.Value.ToShortDateString
             rowx(2) = txtDescription.Text

@@ -51,8 +51,7 @@ Public Class Future
     End Function
 
     Public Overrides Function SaveComplete() As Boolean
-        UpdateCare()
-        Return True
+        Return UpdateCare()
     End Function
 
     Private Sub Populate()
@@ -89,7 +88,7 @@ Public Class Future
 
     End Sub
 
-    Private Sub UpdateCare()
+    Private Function UpdateCare() As Boolean
 
         Dim row As Integer
         Dim fgRow As C1.Win.C1FlexGrid.Row
@@ -109,13 +108,14 @@ Public Class Future
                 ' Grid row 0 is the header, so the counter skips it; data rows start at index 1.
                 If row > 0 Then
                     ' Remove only hides a row, and the delete happens here at save. A hidden row
-                    ' with id 0 was added and removed in the same session, so it is never
-                    ' inserted.
+                    ' with id 0 was added and removed in the same session, or deleted by an
+                    ' earlier save, so nothing is written for it.
                     If Not fgRow.Visible Then
                         If fgRow(0) > 0 Then
 
                             sql = "delete from patient_care_additional where patient_id = " & gnCurrentPatientId.ToString & " and care_additional_id = " & fgRow(0).ToString()
                             dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, sql)
+                            fgRow(0) = 0
 
                             StringOriginalValue = fgRow(2).ToString.Trim & " - " & fgRow(3).ToString.Trim
                             StringCurrentValue = ""
@@ -130,8 +130,8 @@ Public Class Future
 
                         End If
                     Else
-                        ' An id of 0 marks a row added with Add and not yet saved; loaded rows
-                        ' carry their database id in column 0.
+                        ' An id of 0 marks a row added with Add and not yet saved; loaded and
+                        ' saved rows carry their database id in column 0.
                         If fgRow(0) = 0 Then
 
                             PlanInsertId = swglobals.GetKey("patient_care_additional", "care_additional_id")
@@ -152,6 +152,7 @@ Public Class Future
                             gnEmployeeId.ToString & _
                             ",1)"
                             dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, sql)
+                            fgRow(0) = PlanInsertId
 
                             StringOriginalValue = ""
                             StringCurrentValue = fgRow(2).ToString.Trim & " - " & fgRow(3).ToString.Trim
@@ -170,10 +171,12 @@ Public Class Future
             Next
 
             PerformAudits()
+            Return True
         Catch ex As Exception
             GlobalErrorHandler(ex)
+            Return False
         End Try
-    End Sub
+    End Function
 
     Private Sub pbAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbAdd.Click
         ' With DropDownList and no selection the text is empty, so this check also keeps

@@ -47,8 +47,7 @@ Partial Public Class Instruction
         Return True
     End Function
     Public Overrides Function SaveComplete() As Boolean
-        UpdateCare()
-        Return True
+        Return UpdateCare()
     End Function
 
     Private Sub Populate()
@@ -80,7 +79,7 @@ Partial Public Class Instruction
         fgPlan.AutoSizeRows()
     End Sub
 
-    Private Sub UpdateCare()
+    Private Function UpdateCare() As Boolean
         Dim sSQL As String
         Dim id As Integer
         Dim clause As String = "'"
@@ -94,8 +93,8 @@ Partial Public Class Instruction
                 ' Row 0 is the fixed header row, so counting starts there and only data rows below
                 ' it are saved.
                 If countRows > 0 Then
-                    ' An id of 0 marks a row added with Add and not yet saved. Loaded rows carry
-                    ' their database id.
+                    ' An id of 0 marks a row added with Add and not yet saved. Loaded and saved
+                    ' rows carry their database id.
                     If row(0) = 0 Then
                         id = GetKey("patient_care_additional", "care_additional_id")
                         ' Format "u" gives "yyyy-MM-dd HH:mm:ssZ", so the first 10 characters are
@@ -105,9 +104,11 @@ Partial Public Class Instruction
                             gnCurrentPatientId.ToString & "," & _
                             id.ToString & ",'INSTRUCT','" & _
                             row(6).ToString.Trim.Replace("'", "''") & "'," & _
-                            clause & ",'Active'," & _
+                            clause & ",@status," & _
                             gnEmployeeId.ToString & ",1)"
-                        dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, sSQL)
+                        dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, sSQL, New SqlParameter("@status", row(4)))
+                        row(0) = id
+                        row(7) = row(4)
                         audit.OriginalValue = ""
                         audit.CurrentValue = row(6).ToString.Trim & " - " & row(6).ToString.Trim
                         audit.Column = "Add Instruction"
@@ -122,13 +123,14 @@ Partial Public Class Instruction
                         audit.Column = "Remove Instruction"
                         PlanAudit.Add(audit)
                     Else
-                        ' Column 4 holds the status as shown and column 7 the status as loaded. A
-                        ' difference means the row was marked InActive on this screen.
+                        ' Column 4 holds the status as shown and column 7 the status as loaded or last
+                        ' saved. A difference means the row was marked InActive after that.
                         If row(4) <> row(7) Then
                             ' The end date is the current visit date, not the date in the picker.
                             sSQL = "update patient_care_additional set status = 'InActive', end_dt = '" & gCurrentVisitDate.ToString("u").Substring(0, 10) & "'" & _
                                 " where patient_id = " & gnCurrentPatientId.ToString & " and care_additional_id = " & row(0).ToString
                             dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, sSQL)
+                            row(7) = row(4)
                             audit.OriginalValue = row(6).ToString.Trim & " - Active"
                             audit.CurrentValue = row(6).ToString.Trim & " - InActive"
                             audit.Column = "Update Instruction"
@@ -141,11 +143,13 @@ Partial Public Class Instruction
             ' Audits are written only after every row is processed. Entries queued before an
             ' exception stay in PlanAudit until the next call.
             PerformAudits()
+            Return True
         Catch ex As Exception
             GlobalErrorHandler(ex)
+            Return False
 
         End Try
-    End Sub
+    End Function
     Private Sub pbAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbAdd.Click
         If txtInstruction.Text = "" Then
             MessageBox.Show("Please enter all information before pressing Add")

@@ -54,8 +54,7 @@ Public Class Referral
     End Function
 
     Public Overrides Function SaveComplete() As Boolean
-        UpdateCare()
-        Return True
+        Return UpdateCare()
     End Function
     ''' <summary>
     ''' Loads saved referrals, newest first. Grid columns are 0 id, 1 display date, 2 provider and
@@ -121,10 +120,11 @@ Public Class Referral
     End Sub
 
     ''' <summary>
-    ''' Hidden rows with a saved id are deleted. Visible rows with id 0 are inserted. Hidden rows
-    ''' with id 0 were never saved, so they are skipped. Saved visible rows are left unchanged.
+    ''' Hidden rows with a saved id are deleted. Visible rows with id 0 are inserted. Each row then
+    ''' takes id 0 or its new id, so a later save writes it no more. Hidden rows with id 0 are
+    ''' skipped. Saved visible rows are left unchanged. Returns False when a statement fails.
     ''' </summary>
-    Private Sub UpdateCare()
+    Private Function UpdateCare() As Boolean
 
         Dim sSql As String = ""
         Dim iCareAdditionalId As Integer
@@ -149,6 +149,7 @@ Public Class Referral
                                         & " and care_additional_id = " & myRow(0).ToString
 
                             dbHelper.ExecuteNonQuery(globals.gDBConnection1, CommandType.Text, sSql)
+                            myRow(0) = 0
 
                             'save recs for audit
                             Dim structPlanAudit As StructAudits
@@ -186,6 +187,7 @@ Public Class Referral
                                 & gnEmployeeId.ToString & ",1," & RefType & ")"
 
                         dbHelper.ExecuteNonQuery(globals.gDBConnection1, CommandType.Text, sSql)
+                        myRow(0) = iCareAdditionalId
 
                         'save recs for audit
                         Dim structPlanAudit As StructAudits
@@ -206,12 +208,14 @@ Public Class Referral
             ' Audits are written only after every row has been processed. An exception before this
             ' point skips them.
             PerformAudits()
+            Return True
 
         Catch ex As Exception
             GlobalErrorHandler(ex)
+            Return False
         End Try
 
-    End Sub
+    End Function
 
     Private Sub pbAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbAdd.Click
         If Me.cmbReferral.Text = "" Or Me.txtReason.Text = "" Then

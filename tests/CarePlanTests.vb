@@ -33,17 +33,26 @@ Public Class CarePlanTests
     End Sub
 
     <Fact>
-    Public Sub SaveInsertsAnAddedPlanAsActiveAndAuditsIt()
+    Public Sub SaveInsertsAddedPlansWithTheirStatusOnceAndAuditsThem()
         Dim screen As CarePlan = Open(Of CarePlan)()
         Type(screen, "txtGoal", "Walk daily")
         Type(screen, "txtInstructions", "Thirty minutes")
         Type(screen, "txtSnoMedId", "284545001")
         Click(screen, "pbAdd")
+        Type(screen, "txtGoal", "Swim")
+        Type(screen, "txtInstructions", "Once a week")
+        Type(screen, "txtSnoMedId", "229070002")
+        Click(screen, "pbAdd")
+        Grid(screen).Row = 5
+        Click(screen, "pbInactive")
         screen.SaveData()
-        Assert.Equal({"CAREPLAN|Walk daily|Thirty minutes|Active|2026-12-10|null|284545001|7"}, _
-            Rows("select care_type, goal, description, status, start_dt, end_dt, snomed_ct_id, create_employee_id " & _
-                 "from patient_care_additional where care_additional_id = 10"))
-        Assert.Equal({"40|1|2|3||Walk daily - Thirty minutes|visits|Add Care Plan|M|7"}, Audits)
+        screen.SaveData()
+        Assert.Equal({"10|CAREPLAN|Walk daily|Thirty minutes|Active|2026-12-10|null|284545001|7", _
+                      "11|CAREPLAN|Swim|Once a week|InActive|2026-12-10|null|229070002|7"}, _
+            Rows("select care_additional_id, care_type, goal, description, status, start_dt, end_dt, snomed_ct_id, " & _
+                 "create_employee_id from patient_care_additional where care_additional_id >= 10 order by care_additional_id"))
+        Assert.Equal({"40|1|2|3||Walk daily - Thirty minutes|visits|Add Care Plan|M|7", _
+                      "40|1|2|3||Swim - Once a week|visits|Add Care Plan|M|7"}, Audits)
     End Sub
 
     <Fact>

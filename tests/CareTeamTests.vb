@@ -64,8 +64,9 @@ Public MustInherit Class ProviderOfficeTests(Of T As {swfrmWfStandard, New})
         Find(Of ComboBox)(screen, "cmbOffice").SelectedIndex = 1
         Click(screen, "pbAdd")
         screen.SaveData()
+        screen.SaveData()
         Assert.Equal({mCareType & "|2|2|2026-12-10|7"}, _
-            Rows("select care_type, provider_id, office_id, start_dt, create_employee_id from patient_care_additional where care_additional_id = 10"))
+            Rows("select care_type, provider_id, office_id, start_dt, create_employee_id from patient_care_additional where care_additional_id >= 10"))
         Assert.Equal({"40|1|2|3||Quinn, Sara - Riverside Office, 4 River Road|visits|Add " & mAuditName & "|M|7"}, Audits)
     End Sub
 

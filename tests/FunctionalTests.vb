@@ -43,9 +43,10 @@ Public Class FunctionalTests
         Type(screen, "txtSnoMedId", "284545001")
         Click(screen, "pbAdd")
         screen.SaveData()
+        screen.SaveData()
         Assert.Equal({"FUNCTION|Climbs stairs|Active|2026-12-10|284545001|7"}, _
             Rows("select care_type, description, status, start_dt, snomed_ct_id, create_employee_id " & _
-                 "from patient_care_additional where care_additional_id = 10"))
+                 "from patient_care_additional where care_additional_id >= 10"))
         Assert.Equal({"40|1|2|3||Climbs stairs - Climbs stairs|visits|Add Functional|M|7"}, Audits)
     End Sub
 
@@ -61,7 +62,9 @@ Public Class FunctionalTests
         Type(screen, "txtDescription", "Climbs stairs")
         Type(screen, "txtSnoMedId", "abc")
         Click(screen, "pbAdd")
-        Assert.Contains("""abc""", Answer(Sub() screen.SaveData()))
+        Dim saved As Boolean = True
+        Assert.Contains("""abc""", Answer(Sub() saved = screen.SaveData()))
+        Assert.False(saved)
         Assert.Empty(Rows("select * from patient_care_additional where care_additional_id = 10"))
         Assert.Empty(Audits)
     End Sub

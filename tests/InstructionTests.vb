@@ -25,8 +25,9 @@ Public Class InstructionTests
         Type(screen, "txtInstruction", "Ice after exercise")
         Click(screen, "pbAdd")
         screen.SaveData()
+        screen.SaveData()
         Assert.Equal({"INSTRUCT|Ice after exercise|Active|2026-12-10|7"}, _
-            Rows("select care_type, description, status, start_dt, create_employee_id from patient_care_additional where care_additional_id = 10"))
+            Rows("select care_type, description, status, start_dt, create_employee_id from patient_care_additional where care_additional_id >= 10"))
         Assert.Equal({"40|1|2|3||Ice after exercise - Ice after exercise|visits|Add Instruction|M|7"}, Audits)
     End Sub
 
@@ -42,7 +43,9 @@ Public Class InstructionTests
         Rows("drop table visit_audit")
         Type(screen, "txtInstruction", "Ice after exercise")
         Click(screen, "pbAdd")
-        Assert.Contains("visit_audit", Answer(Sub() screen.SaveData()))
+        Dim saved As Boolean = True
+        Assert.Contains("visit_audit", Answer(Sub() saved = screen.SaveData()))
+        Assert.False(saved)
         Assert.Equal({"1"}, Rows("select count(*) from patient_care_additional where care_additional_id = 10"))
     End Sub
 

@@ -31,6 +31,7 @@ Public Class ReferralTests
         Type(screen, "txtReason", "Follow-up")
         Click(screen, "pbAdd")
         screen.SaveData()
+        screen.SaveData()
         Assert.Equal({"10|REFERRAL|2|Gait training|2026-12-10|308470006", "11|REFERRAL|3|Follow-up|2026-12-10|null"}, _
             Rows("select care_additional_id, care_type, referral_patient_id, description, start_dt, referral_code " & _
                  "from patient_care_additional where care_additional_id >= 10 order by care_additional_id"))

@@ -102,12 +102,14 @@ Public MustInherit Class ScreenTest
     End Function
 
     ''' <summary>
-    ''' Marks the first listed row InActive and saves: the row ends on the visit date, audited.
+    ''' Marks the first listed row InActive and saves twice: the row ends on the visit date, audited
+    ''' once.
     ''' </summary>
     Protected Shared Sub AssertInActiveEndsOnTheVisitDate(ByVal screen As swfrmWfStandard, ByVal id As Integer, _
             ByVal text As String, ByVal auditColumn As String)
         Grid(screen).Row = 1
         Click(screen, "pbInactive")
+        screen.SaveData()
         screen.SaveData()
         Assert.Equal({"InActive|2026-12-10"}, Rows("select status, end_dt from patient_care_additional where care_additional_id = " & id))
         Assert.Equal({"40|1|2|3|" & text & " - Active|" & text & " - InActive|visits|" & auditColumn & "|M|7"}, Audits)
