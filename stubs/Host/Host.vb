@@ -43,7 +43,10 @@ Module Host
         window.Controls.Add(screen)
         window.Controls.Add(save)
         AddHandler save.Click, Sub()
-                                   screen.SaveData()
+                                   If Not screen.SaveData() Then
+                                       Console.WriteLine("Save failed: the screen stays open.")
+                                       Return
+                                   End If
                                    Console.WriteLine("Screen has data after save: " & screen.ScreenHasDataCustom())
                                    window.Close()
                                End Sub
