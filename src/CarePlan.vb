@@ -96,7 +96,6 @@ Public Class CarePlan
         Dim strSql As String
         Dim strDate As String
         Dim AuditDataInfo As StructAudits
-        Dim ErrMsg As String = ""
         Try
             For Each rowThis In fgPlan.Rows
                 ' Row 0 holds no plan data and is skipped.

@@ -97,8 +97,6 @@ Public Class Functional
         Dim intCareId As Integer
         Dim audit As StructAudits
         Dim dtStart As String
-        Dim dtEnd As String
-        Dim st As String = ""
 
         Try
 

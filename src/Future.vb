@@ -1,7 +1,6 @@
 Imports melralin.solutions.globals
 Imports melralin.solutions.globals.swglobals
 Imports melralin.solutions.swdbhelper
-Imports C1.Win.C1FlexGrid.Util
 Imports C1.Win.C1FlexGrid
 Imports System.Data
 Imports System.Data.SqlClient

@@ -86,7 +86,6 @@ Partial Public Class Instruction
         Dim row As C1.Win.C1FlexGrid.Row
         Dim countRows As Integer
         Dim audit As StructAudits
-        Dim OriginalValue As String = ""
 
         Try
             For Each row In fgPlan.Rows

@@ -298,7 +298,6 @@ Public Class Referral
     ''' </summary>
     Private Sub PopulateCombos()
         Dim rowR As SqlClient.SqlDataReader
-        Dim rowC As C1.Win.C1FlexGrid.Row
         Dim sSQL As String
         Dim tempName As String
 
