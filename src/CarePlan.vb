@@ -185,11 +185,9 @@ Public Class CarePlan
         Dim snomed_id As Long
         frmTemp.ShowDialog()
         snomed_id = frmTemp.SNOMEDCode
-        Dim msg As String
-        msg = frmTemp.Description
         ' A goal the user already typed is kept, while the SNOMED id is always replaced.
         If Me.txtGoal.Text = "" Then
-            Me.txtGoal.Text = msg
+            Me.txtGoal.Text = frmTemp.Description
         End If
         Me.txtSnoMedId.Text = snomed_id.ToString
         frmTemp.Dispose()

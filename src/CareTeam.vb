@@ -149,7 +149,7 @@ Public Class CareTeam
         drGridRow(4) = Providers(cmbProvider.SelectedIndex)
         drGridRow(5) = Offices(cmbOffice.SelectedIndex)
         ' Column 6 keeps the Date value that UpdateCare later writes as start_dt.
-        drGridRow(6) = CDate(dtpDate.Value)
+        drGridRow(6) = dtpDate.Value
         fgPlan.AutoSizeRows()
         ClearFields()
 

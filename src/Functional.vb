@@ -183,17 +183,15 @@ Public Class Functional
 
         Dim x As GetSnomed
         Dim s As Long
-        Dim desc As String
 
         x = New GetSnomed("", "", s)
         x.ShowDialog()
         s = x.SNOMEDCode
-        desc = x.Description
 
         ' Text the user has already typed is kept; the looked-up description only fills an empty
         ' box.
         If Me.txtDescription.Text = "" Then
-            Me.txtDescription.Text = desc
+            Me.txtDescription.Text = x.Description
         End If
 
         Me.txtSnoMedId.Text = s.ToString

@@ -93,10 +93,6 @@ Public Class Future
         Dim fgRow As C1.Win.C1FlexGrid.Row
         Dim PlanInsertId As Integer
 
-        Dim StringOriginalValue As String
-        Dim StringCurrentValue As String
-        Dim StringColumn As String
-
         Dim Audits As New StructAudits
         Dim sql As String = ""
         Dim mdte As String
@@ -116,13 +112,9 @@ Public Class Future
                             dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, sql)
                             fgRow(0) = 0
 
-                            StringOriginalValue = fgRow(2).ToString.Trim & " - " & fgRow(3).ToString.Trim
-                            StringCurrentValue = ""
-                            StringColumn = "Remove Future Appointment"
-
-                            Audits.OriginalValue = StringOriginalValue
-                            Audits.CurrentValue = StringCurrentValue
-                            Audits.Column = StringColumn
+                            Audits.OriginalValue = fgRow(2).ToString.Trim & " - " & fgRow(3).ToString.Trim
+                            Audits.CurrentValue = ""
+                            Audits.Column = "Remove Future Appointment"
                             ' StructAudits is a value type, so Add stores a boxed copy and reusing
                             ' Audits does not change entries already in the list.
                             Me.PlanAudit.Add(Audits)
@@ -153,13 +145,9 @@ Public Class Future
                             dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, sql)
                             fgRow(0) = PlanInsertId
 
-                            StringOriginalValue = ""
-                            StringCurrentValue = fgRow(2).ToString.Trim & " - " & fgRow(3).ToString.Trim
-                            StringColumn = "Add Future Appointment"
-
-                            Audits.OriginalValue = StringOriginalValue
-                            Audits.CurrentValue = StringCurrentValue
-                            Audits.Column = StringColumn
+                            Audits.OriginalValue = ""
+                            Audits.CurrentValue = fgRow(2).ToString.Trim & " - " & fgRow(3).ToString.Trim
+                            Audits.Column = "Add Future Appointment"
                             Me.PlanAudit.Add(Audits)
                         End If
 
