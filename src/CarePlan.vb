@@ -241,7 +241,7 @@ Public Class CarePlan
 
 #Region " Control Event Routines "
 
-    Private Sub pbRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbInactive.Click
+    Private Sub pbInactive_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbInactive.Click
         ' Only the grid value changes here, and the database is updated on save.
         If fgPlan.Row <= 0 Then
             Exit Sub

@@ -61,14 +61,14 @@ Public Class CareTeam
         While dr.Read
             ' Grid columns are 0 id (0 means not yet saved), 1 display date, 2 provider, 3 office,
             ' 4 provider id, 5 office id, 6 start date as a Date.
-            Dim dm As Row = fgPlan.Rows.Add
-            dm(0) = intNullToEmpty(dr("care_additional_id")).ToString
-            dm(1) = dtNullToEmpty(dr("start_dt")).ToShortDateString
-            dm(2) = sNullToEmpty(dr("first_name")) & " " & sNullToEmpty(dr("last_name"))
-            dm(3) = sNullToEmpty(dr("name")) & ", " & sNullToEmpty(dr("address1"))
-            dm(4) = intNullToEmpty(dr("provider_id")).ToString
-            dm(5) = intNullToEmpty(dr("office_id")).ToString
-            dm(6) = dtNullToEmpty(dr("start_dt"))
+            Dim gridRow As Row = fgPlan.Rows.Add
+            gridRow(0) = intNullToEmpty(dr("care_additional_id")).ToString
+            gridRow(1) = dtNullToEmpty(dr("start_dt")).ToShortDateString
+            gridRow(2) = sNullToEmpty(dr("first_name")) & " " & sNullToEmpty(dr("last_name"))
+            gridRow(3) = sNullToEmpty(dr("name")) & ", " & sNullToEmpty(dr("address1"))
+            gridRow(4) = intNullToEmpty(dr("provider_id")).ToString
+            gridRow(5) = intNullToEmpty(dr("office_id")).ToString
+            gridRow(6) = dtNullToEmpty(dr("start_dt"))
         End While
         dr.Close()
         fgPlan.AutoSizeRows()
@@ -80,44 +80,44 @@ Public Class CareTeam
 
         Try
             ' Row 0 is the header row, so the counter skips it.
-            For Each pl As Row In fgPlan.Rows
+            For Each gridRow As Row In fgPlan.Rows
                 Dim sSQL, sDt As String
-                Dim au As New StructAudits
+                Dim audit As New StructAudits
                 ' Hidden rows were removed by the user. A hidden row with id 0 was never saved, or
                 ' was deleted by an earlier save, so neither branch writes anything for it.
                 If i > 0 Then
                     'check for visible = false 
-                    If Not pl.Visible Then
-                        If pl(0) > 0 Then
+                    If Not gridRow.Visible Then
+                        If gridRow(0) > 0 Then
                             'delete case
                             sSQL = "delete from patient_care_additional where patient_id = " & gnCurrentPatientId.ToString
-                            sSQL &= " and care_additional_id = " & pl(0).ToString
+                            sSQL &= " and care_additional_id = " & gridRow(0).ToString
                             ExecuteNonQuery(gDBConnection1, CommandType.Text, sSQL)
-                            pl(0) = 0
-                            au.OriginalValue = pl(2).ToString.Trim & " - " & pl(3).ToString.Trim
-                            au.CurrentValue = ""
-                            au.Column = "Remove Care Team"
-                            PlanAudit.Add(au)
+                            gridRow(0) = 0
+                            audit.OriginalValue = gridRow(2).ToString.Trim & " - " & gridRow(3).ToString.Trim
+                            audit.CurrentValue = ""
+                            audit.Column = "Remove Care Team"
+                            PlanAudit.Add(audit)
                         End If
                         'check add new 
-                    ElseIf pl(0) = 0 Then
-                        Dim iCase As Integer = GetKey("patient_care_additional", "care_additional_id")
+                    ElseIf gridRow(0) = 0 Then
+                        Dim iKey As Integer = GetKey("patient_care_additional", "care_additional_id")
                         ' The "u" format starts with yyyy-MM-dd, so the first 10 characters give
                         ' the date with no time part.
-                        sDt = "'" & CDate(pl(6)).ToString("u").Substring(0, 10) & "'"
+                        sDt = "'" & CDate(gridRow(6)).ToString("u").Substring(0, 10) & "'"
                         sSQL = "insert into patient_care_additional (patient_id, care_additional_id, care_type, provider_id, office_id, "
                         sSQL &= "start_dt, create_employee_id, row_version ) values ("
-                        sSQL &= gnCurrentPatientId.ToString & "," & iCase.ToString & ",'CARETEAM','"
-                        sSQL &= pl(4).ToString.Trim & "','" & pl(5).ToString.Trim & "',"
+                        sSQL &= gnCurrentPatientId.ToString & "," & iKey.ToString & ",'CARETEAM','"
+                        sSQL &= gridRow(4).ToString.Trim & "','" & gridRow(5).ToString.Trim & "',"
                         sSQL &= sDt & "," & gnEmployeeId.ToString & ",1)"
 
                         ExecuteNonQuery(gDBConnection1, CommandType.Text, sSQL)
-                        pl(0) = iCase
+                        gridRow(0) = iKey
 
-                        au.OriginalValue = ""
-                        au.CurrentValue = pl(2).ToString.Trim & " - " & pl(3).ToString.Trim
-                        au.Column = "Add Care Team"
-                        PlanAudit.Add(au)
+                        audit.OriginalValue = ""
+                        audit.CurrentValue = gridRow(2).ToString.Trim & " - " & gridRow(3).ToString.Trim
+                        audit.Column = "Add Care Team"
+                        PlanAudit.Add(audit)
                     End If
                 End If
                 i += 1
@@ -155,13 +155,13 @@ Public Class CareTeam
 
     End Sub
     Private Sub PerformAudits()
-        Dim au As StructAudits
+        Dim audit As StructAudits
         Dim i As Integer
         While i < PlanAudit.Count
-            au = CType(PlanAudit.Item(i), StructAudits)
+            audit = CType(PlanAudit.Item(i), StructAudits)
             AuditInsert(ZScreenId, gnCurrentPatientId, gnCurrentCaseId, _
-                        gnCurrentVisitId, au.OriginalValue, au.CurrentValue, "visits", _
-                        au.Column, "M")
+                        gnCurrentVisitId, audit.OriginalValue, audit.CurrentValue, "visits", _
+                        audit.Column, "M")
             i += 1
         End While
         PlanAudit.Clear()

@@ -181,21 +181,21 @@ Public Class Functional
 
     Private Sub pbGetSnoMed_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbGetSnoMed.Click
 
-        Dim x As GetSnomed
-        Dim s As Long
+        Dim frmSnomed As GetSnomed
+        Dim snomedCode As Long
 
-        x = New GetSnomed("", "", s)
-        x.ShowDialog()
-        s = x.SNOMEDCode
+        frmSnomed = New GetSnomed("", "", snomedCode)
+        frmSnomed.ShowDialog()
+        snomedCode = frmSnomed.SNOMEDCode
 
         ' Text the user has already typed is kept; the looked-up description only fills an empty
         ' box.
         If Me.txtDescription.Text = "" Then
-            Me.txtDescription.Text = x.Description
+            Me.txtDescription.Text = frmSnomed.Description
         End If
 
-        Me.txtSnoMedId.Text = s.ToString
-        x.Dispose()
+        Me.txtSnoMedId.Text = snomedCode.ToString
+        frmSnomed.Dispose()
 
     End Sub
 
@@ -252,7 +252,7 @@ Public Class Functional
         End If
     End Function
 
-    Private Sub pbRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbInactive.Click
+    Private Sub pbInactive_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbInactive.Click
         ' A Row of -1 means no selection and 0 means the header; neither can be deactivated.
         If fgPlan.Row < 1 Then
             Exit Sub

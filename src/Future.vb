@@ -89,19 +89,19 @@ Public Class Future
 
     Private Function UpdateCare() As Boolean
 
-        Dim row As Integer
+        Dim iRow As Integer
         Dim fgRow As C1.Win.C1FlexGrid.Row
         Dim PlanInsertId As Integer
 
-        Dim Audits As New StructAudits
+        Dim Audit As New StructAudits
         Dim sql As String = ""
-        Dim mdte As String
+        Dim strDate As String
 
         Try
 
             For Each fgRow In Me.fgPlan.Rows
                 ' Grid row 0 is the header, so the counter skips it; data rows start at index 1.
-                If row > 0 Then
+                If iRow > 0 Then
                     ' Remove only hides a row, and the delete happens here at save. A hidden row
                     ' with id 0 was added and removed in the same session, or deleted by an
                     ' earlier save, so nothing is written for it.
@@ -112,12 +112,12 @@ Public Class Future
                             dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, sql)
                             fgRow(0) = 0
 
-                            Audits.OriginalValue = fgRow(2).ToString.Trim & " - " & fgRow(3).ToString.Trim
-                            Audits.CurrentValue = ""
-                            Audits.Column = "Remove Future Appointment"
+                            Audit.OriginalValue = fgRow(2).ToString.Trim & " - " & fgRow(3).ToString.Trim
+                            Audit.CurrentValue = ""
+                            Audit.Column = "Remove Future Appointment"
                             ' StructAudits is a value type, so Add stores a boxed copy and reusing
-                            ' Audits does not change entries already in the list.
-                            Me.PlanAudit.Add(Audits)
+                            ' Audit does not change entries already in the list.
+                            Me.PlanAudit.Add(Audit)
 
                         End If
                     Else
@@ -130,7 +130,7 @@ Public Class Future
 
                             ' The "u" format gives "yyyy-MM-dd HH:mm:ssZ", so the first 10
                             ' characters keep only the date part, quoted for the SQL text.
-                            mdte = "'" & CType(fgRow(6), Date).ToString("u").Substring(0, 10) & "'"
+                            strDate = "'" & CType(fgRow(6), Date).ToString("u").Substring(0, 10) & "'"
 
                             ' Provider and office ids come from columns 4 and 5, not from the
                             ' display text in columns 2 and 3.
@@ -139,22 +139,22 @@ Public Class Future
                             PlanInsertId.ToString & ",'FUTURE','" & _
                             fgRow(4).ToString.Trim & "','" & _
                             fgRow(5).ToString.Trim & "'," & _
-                            mdte & "," & _
+                            strDate & "," & _
                             gnEmployeeId.ToString & _
                             ",1)"
                             dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, sql)
                             fgRow(0) = PlanInsertId
 
-                            Audits.OriginalValue = ""
-                            Audits.CurrentValue = fgRow(2).ToString.Trim & " - " & fgRow(3).ToString.Trim
-                            Audits.Column = "Add Future Appointment"
-                            Me.PlanAudit.Add(Audits)
+                            Audit.OriginalValue = ""
+                            Audit.CurrentValue = fgRow(2).ToString.Trim & " - " & fgRow(3).ToString.Trim
+                            Audit.Column = "Add Future Appointment"
+                            Me.PlanAudit.Add(Audit)
                         End If
 
                     End If
                 End If
 
-                row = row + 1
+                iRow = iRow + 1
             Next
 
             PerformAudits()
@@ -195,10 +195,10 @@ Public Class Future
     Private Sub PerformAudits()
 
         Dim i As Integer
-        Dim PlanAudits As StructAudits
+        Dim Audit As StructAudits
         For i = 0 To PlanAudit.Count - 1
-            PlanAudits = PlanAudit(i)
-            AuditInsert(Me.ZScreenId, gnCurrentPatientId, gnCurrentCaseId, gnCurrentVisitId, PlanAudits.OriginalValue, PlanAudits.CurrentValue, "visits", PlanAudits.Column, "M")
+            Audit = PlanAudit(i)
+            AuditInsert(Me.ZScreenId, gnCurrentPatientId, gnCurrentCaseId, gnCurrentVisitId, Audit.OriginalValue, Audit.CurrentValue, "visits", Audit.Column, "M")
         Next
         ' Cleared after writing, so a later save does not record the same audit entries again.
         PlanAudit.Clear()

@@ -82,7 +82,7 @@ Partial Public Class Instruction
     Private Function UpdateCare() As Boolean
         Dim sSQL As String
         Dim id As Integer
-        Dim clause As String = "'"
+        Dim startDate As String
         Dim row As C1.Win.C1FlexGrid.Row
         Dim countRows As Integer
         Dim audit As StructAudits
@@ -98,12 +98,12 @@ Partial Public Class Instruction
                         id = GetKey("patient_care_additional", "care_additional_id")
                         ' Format "u" gives "yyyy-MM-dd HH:mm:ssZ", so the first 10 characters are
                         ' the yyyy-MM-dd date.
-                        clause = "'" & CDate(row(9)).ToString("u").Substring(0, 10) & "'"
+                        startDate = "'" & CDate(row(9)).ToString("u").Substring(0, 10) & "'"
                         sSQL = "insert into patient_care_additional (patient_id, care_additional_id, care_type, description, start_dt, status, create_employee_id, row_version ) values (" & _
                             gnCurrentPatientId.ToString & "," & _
                             id.ToString & ",'INSTRUCT','" & _
                             row(6).ToString.Trim.Replace("'", "''") & "'," & _
-                            clause & ",@status," & _
+                            startDate & ",@status," & _
                             gnEmployeeId.ToString & ",1)"
                         dbHelper.ExecuteNonQuery(gDBConnection1, CommandType.Text, sSQL, New SqlParameter("@status", row(4)))
                         row(0) = id
@@ -188,7 +188,7 @@ Partial Public Class Instruction
         Return False
     End Function
 
-    Private Sub pbRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbInactive.Click
+    Private Sub pbInactive_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbInactive.Click
         ' Row is -1 with no selection and 0 on the header, and neither is an instruction.
         If fgPlan.Row <= 0 Then
             Exit Sub

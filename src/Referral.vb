@@ -62,7 +62,7 @@ Public Class Referral
     ''' </summary>
     Private Sub Populate()
         Dim rowC As C1.Win.C1FlexGrid.Row
-        Dim rowR As SqlClient.SqlDataReader
+        Dim dr As SqlClient.SqlDataReader
         Dim sSQL As String
 
         sSQL = "select care_additional_id, a.referral_patient_id , b.first_name, b.last_name, b.title, b.credentials, " _
@@ -73,48 +73,48 @@ Public Class Referral
             & " and a.referral_patient_id = b.patient_id" _
             & " order by a.start_dt desc"
 
-        rowR = dbHelper.ExecuteReader(globals.gDBConnection1, CommandType.Text, sSQL)
+        dr = dbHelper.ExecuteReader(globals.gDBConnection1, CommandType.Text, sSQL)
         Dim tempDoc As String
-        While rowR.Read
+        While dr.Read
 
             'Add Rows to Flexgrid
             rowC = Me.fgPlan.Rows.Add
 
             'getdoctor name
 
-            tempDoc = globals.sNullToEmpty(rowR("last_name")) & _
-                    ", " & globals.sNullToEmpty(rowR("first_name"))
-            If globals.sNullToEmpty(rowR("credentials")) <> "" Then
-                tempDoc += ", " & globals.sNullToEmpty(rowR("credentials"))
+            tempDoc = globals.sNullToEmpty(dr("last_name")) & _
+                    ", " & globals.sNullToEmpty(dr("first_name"))
+            If globals.sNullToEmpty(dr("credentials")) <> "" Then
+                tempDoc += ", " & globals.sNullToEmpty(dr("credentials"))
 
             End If
 
-            rowC(0) = globals.intNullToEmpty(rowR("care_additional_id")).ToString
-            rowC(1) = globals.dtNullToEmpty(rowR("start_dt")).ToShortDateString
-            rowC(2) = tempdoc
+            rowC(0) = globals.intNullToEmpty(dr("care_additional_id")).ToString
+            rowC(1) = globals.dtNullToEmpty(dr("start_dt")).ToShortDateString
+            rowC(2) = tempDoc
 
-            If globals.sNullToEmpty(rowR("reffdesc")) <> "" Then
-                rowC(2) += (Chr(13) & Chr(10) & globals.sNullToEmpty(rowR("reffdesc")))
+            If globals.sNullToEmpty(dr("reffdesc")) <> "" Then
+                rowC(2) += (Chr(13) & Chr(10) & globals.sNullToEmpty(dr("reffdesc")))
             End If
 
-            rowC(3) = globals.sNullToEmpty(rowR("description"))
+            rowC(3) = globals.sNullToEmpty(dr("description"))
 
             'save patient_id in hidden field
-            rowC(4) = globals.intNullToEmpty(rowR("referral_patient_id")).ToString
+            rowC(4) = globals.intNullToEmpty(dr("referral_patient_id")).ToString
 
-            rowC(5) = globals.dtNullToEmpty(rowR("start_dt"))
+            rowC(5) = globals.dtNullToEmpty(dr("start_dt"))
 
             'for some reason, changes row back to string when used in UpdateCare.
             'changing back to long is only way to fix problem
-            If globals.bigintNullToEmpty(rowR("referral_code")) > 0 Then
+            If globals.bigintNullToEmpty(dr("referral_code")) > 0 Then
                 ' Left empty when there is no code, which UpdateCare reads as a null
                 ' referral_code.
-                rowC(6) = globals.bigintNullToEmpty(rowR("referral_code"))
+                rowC(6) = globals.bigintNullToEmpty(dr("referral_code"))
             End If
         End While
 
         'close reader
-        rowR.Close()
+        dr.Close()
         Me.fgPlan.AutoSizeRows()
 
     End Sub
@@ -129,7 +129,7 @@ Public Class Referral
         Dim sSql As String = ""
         Dim iCareAdditionalId As Integer
         Dim myRow As C1.Win.C1FlexGrid.Row
-        Dim Row As Integer
+        Dim iRow As Integer
         Dim RefType As String
         Dim RefDt As String
 
@@ -140,7 +140,7 @@ Public Class Referral
             For Each myRow In fgPlan.Rows
 
                 'skip the header row
-                If Row > 0 Then
+                If iRow > 0 Then
 
                     'create sql for deletions/inactives 
                     If Not myRow.Visible Then
@@ -183,7 +183,7 @@ Public Class Referral
                                 & gnCurrentPatientId.ToString & "," & iCareAdditionalId.ToString & "," _
                                 & "'REFERRAL'," & myRow(4).ToString.Trim & ",'" _
                                 & myRow(3).ToString.Trim.Replace("'", "''") & "'," _
-                                & refdt & "," _
+                                & RefDt & "," _
                                 & gnEmployeeId.ToString & ",1," & RefType & ")"
 
                         dbHelper.ExecuteNonQuery(globals.gDBConnection1, CommandType.Text, sSql)
@@ -200,7 +200,7 @@ Public Class Referral
                     End If
 
                 End If
-                Row += 1
+                iRow += 1
 
 
             Next
@@ -256,11 +256,11 @@ Public Class Referral
     ''' </summary>
     Private Sub PerformAudits()
         For intX As Integer = 0 To Me.PlanAudit.Count - 1
-            Dim struct As StructAudits = PlanAudit.Item(intX)
+            Dim audit As StructAudits = PlanAudit.Item(intX)
 
             'save to visit_audit table
-            globals.AuditInsert(Me.ZScreenId, gnCurrentPatientId, gnCurrentCaseId, gnCurrentVisitId, struct.OriginalValue, _
-                struct.CurrentValue, "visits", struct.Column, "M")
+            globals.AuditInsert(Me.ZScreenId, gnCurrentPatientId, gnCurrentCaseId, gnCurrentVisitId, audit.OriginalValue, _
+                audit.CurrentValue, "visits", audit.Column, "M")
 
         Next
 
@@ -297,30 +297,30 @@ Public Class Referral
     ''' Must fill cmbReferral and ReferralPatient together so their indexes stay in step.
     ''' </summary>
     Private Sub PopulateCombos()
-        Dim rowR As SqlClient.SqlDataReader
+        Dim dr As SqlClient.SqlDataReader
         Dim sSQL As String
         Dim tempName As String
 
         sSQL = "select patient_id , title,  first_name, last_name, credentials from patient where (status = 'Active' or status is null) " _
          & " and referral = 'Y' order by last_name "
 
-        rowR = dbHelper.ExecuteReader(globals.gDBConnection1, CommandType.Text, sSQL)
+        dr = dbHelper.ExecuteReader(globals.gDBConnection1, CommandType.Text, sSQL)
 
 
-        While rowR.Read
+        While dr.Read
 
-            tempName = globals.sNullToEmpty(rowR("last_name")) & _
-                ", " & globals.sNullToEmpty(rowR("first_name"))
-            If globals.sNullToEmpty(rowR("credentials")) <> "" Then
-                tempName += ", " & globals.sNullToEmpty(rowR("credentials"))
+            tempName = globals.sNullToEmpty(dr("last_name")) & _
+                ", " & globals.sNullToEmpty(dr("first_name"))
+            If globals.sNullToEmpty(dr("credentials")) <> "" Then
+                tempName += ", " & globals.sNullToEmpty(dr("credentials"))
             End If
 
             Me.cmbReferral.Items.Add(tempName)
-            Me.ReferralPatient.Add(globals.intNullToEmpty(rowR("patient_id")))
+            Me.ReferralPatient.Add(globals.intNullToEmpty(dr("patient_id")))
         End While
 
         'close reader
-        rowR.Close()
+        dr.Close()
 
         If Me.cmbReferral.Items.Count > 0 Then
             Me.cmbReferral.SelectedIndex = 0
