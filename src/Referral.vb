@@ -94,7 +94,7 @@ Public Class Referral
             rowC(2) = tempDoc
 
             If globals.sNullToEmpty(dr("reffdesc")) <> "" Then
-                rowC(2) += (Chr(13) & Chr(10) & globals.sNullToEmpty(dr("reffdesc")))
+                rowC(2) += (vbCrLf & globals.sNullToEmpty(dr("reffdesc")))
             End If
 
             rowC(3) = globals.sNullToEmpty(dr("description"))
@@ -233,7 +233,7 @@ Public Class Referral
         rowC(1) = Me.dtpDate.Value.ToShortDateString
         rowC(2) = cmbReferral.Text.Trim
         If cmbReferredTo.Text <> "" Then
-            rowC(2) += (Chr(13) & Chr(10) & cmbReferredTo.Text)
+            rowC(2) += (vbCrLf & cmbReferredTo.Text)
         End If
         rowC(3) = Me.txtReason.Text
         ' Relies on ReferralPatient having one entry per combo item in the same order.
